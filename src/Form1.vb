@@ -55,7 +55,8 @@ seExit1:  '若有错误执行
     End Sub
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         ' Stopping and restarting the timer makes the 900 ms interval count from the end of the
-        ' check.
+        ' check. A failed check is skipped, and the timer still restarts.
+        On Error Resume Next
         Timer1.Enabled = False
         Button3.Text = Now
         Call Galnotia()

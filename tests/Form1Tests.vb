@@ -97,6 +97,12 @@ Public Class Form1Tests
                          "      无法识别的USB设备      在接口:4|1" & vbLf &
                          "  本机USB接口|-1" & vbLf &
                          "    USB Composite Device|2" & vbLf, Tree(f.TreeView1.Nodes))
+            ' A failed query skips that tick only: the next one lists the devices again.
+            IO.File.Delete(ListFile)
+            WaitForTick()
+            IO.File.WriteAllLines(ListFile, {"USB Root Hub|USB\ROOT_HUB\4&1"})
+            WaitForTick()
+            Assert.Equal("通用串行总线控制器|-1" & vbLf & "  本机USB接口|-1" & vbLf, Tree(f.TreeView1.Nodes))
         End Using
     End Sub
 
