@@ -20,7 +20,7 @@ Public Class Form1
     ''' Lists Win32_USBHub entries into the hidden ListBox and rebuilds the tree only when the count
     ''' changes or OldCount was reset to 0.
     ''' </summary>
-    Private Sub Galnotia()
+    Private Sub ListUsbDevices()
         Dim Lbname As Object, Item As Object, oWMIService As Object
         Dim C%, Hubname$, Equename$, Equecherl$
         Dim strComputer$
@@ -59,7 +59,7 @@ seExit1:  '若有错误执行
         On Error Resume Next
         Timer1.Enabled = False
         Button3.Text = Now
-        Call Galnotia()
+        Call ListUsbDevices()
         Timer1.Enabled = True
     End Sub
 
