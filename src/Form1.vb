@@ -21,23 +21,23 @@ Public Class Form1
     ''' changes or OldCount was reset to 0.
     ''' </summary>
     Private Sub ListUsbDevices()
-        Dim Lbname As Object, Item As Object, oWMIService As Object
-        Dim C%, Hubname$, Equename$, Equecherl$
+        Dim Hubs As Object, Item As Object, oWMIService As Object
+        Dim C%, Hubname$, Equename$, DeviceID$
         Dim strComputer$
         strComputer = "."
         oWMIService = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & strComputer & "\root\cimv2")
-        Lbname = oWMIService.ExecQuery("Select * from Win32_USBHub") '呼叫管理
+        Hubs = oWMIService.ExecQuery("Select * from Win32_USBHub") '呼叫管理
         ListBox1.Items.Clear()
         ' Set after the query, so a failed GetObject or ExecQuery still raises; errors while
         ' reading items leave the tree as it was.
         On Error GoTo seExit1  '若有错误跳转到seExit1执行
-        For Each Item In Lbname
+        For Each Item In Hubs
             Hubname = Item.Description '名称
-            Equecherl = Item.DeviceID '硬件说明
+            DeviceID = Item.DeviceID '硬件说明
             Equename = Item.PNPDeviceID '管理装置
             ' Stored as Description|PNPDeviceID|DeviceID; ShowTreeView reads the first and last
             ' fields.
-            ListBox1.Items.Add(Hubname & "|" & Equename & "|" & Equecherl)
+            ListBox1.Items.Add(Hubname & "|" & Equename & "|" & DeviceID)
         Next
         C = ListBox1.Items.Count()
         '加入树状
